@@ -7,9 +7,20 @@ Imports Microsoft.Office.Tools.Ribbon
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Interop.Word
 Imports System.Text.RegularExpressions
+Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
 
 
 Public Class Ribbon1
+    Public WS As New CRMWebservice
+    Public connected As Boolean = False
+    ' One XmlNode per ticked record, with a child element per field named by the field.
+    Public listOfReplaces As New List(Of XmlNode)
+    ' Each record id among the values of listOfReplaces -> the label of that record.
+    Public resolvedRefList As New Dictionary(Of String, String)
+    ' Kept while Word runs, so the ticks stay for Create Doc.
+    Private moduleDialog As New ModuleForm
+
     Private Sub Ribbon1_Load(ByVal sender As System.Object, ByVal e As RibbonUIEventArgs) Handles MyBase.Load
         Button1.Label = Utils.Translation.GetString("Ribbon1_Button1_label")
         Button2.Label = Utils.Translation.GetString("Ribbon1_Button2_label")
@@ -165,7 +176,48 @@ Public Class Ribbon1
         End Try
     End Sub
 
-   
+    Public Sub chooseModule()
+        moduleDialog.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Reads the ticked records of the module dialog into listOfReplaces and resolves the record
+    ''' ids among their values. Returns False after a message when a CRM call fails.
+    ''' </summary>
+    Public Function getUserFromTree() As Boolean
+        Try
+            listOfReplaces = New List(Of XmlNode)
+            resolvedRefList = New Dictionary(Of String, String)
+            For Each node As System.Windows.Forms.TreeNode In moduleDialog.TreeView1.Nodes
+                If node.Checked Then
+                    Dim record As JObject = node.Tag
+                    listOfReplaces.Add(JsonConvert.DeserializeXmlNode(record.ToString(), "record").DocumentElement)
+                    For Each field As JProperty In record.Properties()
+                        Dim value As String = field.Value.ToString()
+                        If Regex.IsMatch(value, "^\d+x\d+$") And Not resolvedRefList.ContainsKey(value) Then
+                            resolvedRefList(value) = WS.GetLabel(WS.Retrieve(value))
+                        End If
+                    Next
+                End If
+            Next
+            Return True
+        Catch ex As Exception
+            MsgBox("getUserFromTree: " & ex.Message, MsgBoxStyle.Critical, Utils.Translation.GetString("Header"))
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Records the letter in the CRM: a Documents record titled with the document's name, assigned
+    ''' to the logged-in user, related to every merged record.
+    ''' </summary>
+    Public Sub updateDocumentRel(ByVal doc As Word.Document)
+        Dim letter As JObject = WS.Create("Documents", New JObject From {{"title", doc.Name}, {"assigned_user_id", WS.userId}})
+        For Each node As XmlNode In listOfReplaces
+            WS.AddRelated(node.SelectSingleNode("id").InnerText, letter("id"))
+        Next
+    End Sub
+
     ''' <summary>
     ''' Replaces each [QUASARIX-field] tag in range with the matching child of node. Returns False
     ''' after showing its own message box.
