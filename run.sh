@@ -4,7 +4,7 @@
 # Installs mono-complete and xvfb when missing and maps the CRM's host name to this machine.
 set -euo pipefail
 cd "$(dirname "$0")"
-if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null; then
+if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null || ! command -v xauth >/dev/null; then
   apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-complete xvfb xauth
 fi
 grep -q "demo.co.quasarix.de" /etc/hosts || echo "127.0.0.1 demo.co.quasarix.de" >> /etc/hosts
