@@ -188,7 +188,7 @@ Public Class Ribbon1
         Try
             listOfReplaces = New List(Of XmlNode)
             resolvedRefList = New Dictionary(Of String, String)
-            For Each node As System.Windows.Forms.TreeNode In moduleDialog.TreeView1.Nodes
+            For Each node As TreeNode In moduleDialog.TreeView1.Nodes
                 If node.Checked Then
                     Dim record As JObject = node.Tag
                     listOfReplaces.Add(JsonConvert.DeserializeXmlNode(record.ToString(), "record").DocumentElement)
