@@ -256,7 +256,7 @@ Public Class Ribbon1
                     With range.Find
                         .Execute(FindText:=SearchText, ReplaceWith:=RplcText, _
                                  MatchCase:=True, MatchWildcards:=False, _
-                                 Forward:=True, Wrap:=Word.WdFindWrap.wdFindStop)
+                                 Forward:=True, Wrap:=Word.WdFindWrap.wdFindStop, Replace:=Word.WdReplace.wdReplaceOne)
                     End With
                 Catch ex As Exception
                     'preseve original style formatting

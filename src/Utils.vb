@@ -15,9 +15,9 @@ Module Utils
         Try
             Dim RegKey As RegistryKey
             RegKey = Registry.CurrentUser
-            If Not RegKey.OpenSubKey(regpath) Is Nothing Then
-                Dim RegKey2 As RegistryKey
-                RegKey2 = RegKey.OpenSubKey(regpath)
+            Dim RegKey2 As RegistryKey
+            RegKey2 = RegKey.OpenSubKey(regpath)
+            If Not RegKey2 Is Nothing Then
                 Dim valueRead As String
                 valueRead = RegKey2.GetValue(wert)
                 RegKey2.Close()
@@ -37,8 +37,12 @@ Module Utils
             RegKey = Registry.CurrentUser
             ' CreateSubKey only makes sure the key exists here. The writable handle is opened
             ' separately below.
-            If RegKey.OpenSubKey(regpath) Is Nothing Then
-                RegKey.CreateSubKey(regpath)
+            Dim RegKey2 As RegistryKey
+            RegKey2 = RegKey.OpenSubKey(regpath)
+            If RegKey2 Is Nothing Then
+                RegKey.CreateSubKey(regpath).Close()
+            Else
+                RegKey2.Close()
             End If
             Dim RegKey3 As RegistryKey
             ' The True argument is required. A handle opened without it is read-only, and SetValue

@@ -15,6 +15,11 @@ Namespace Microsoft.Office.Interop.Word
         wdFindStop = 0
     End Enum
 
+    Public Enum WdReplace
+        wdReplaceNone = 0
+        wdReplaceOne = 1
+    End Enum
+
     Public Class Application
         Public ActiveDocument As Document
         Public ReadOnly Documents As New Documents With {.Application = Me}
@@ -189,14 +194,15 @@ Namespace Microsoft.Office.Interop.Word
     Public Class Find
         Friend Range As Range
 
-        ''' <summary>Replaces the first match inside the range and shrinks the range to the replacement.</summary>
+        ''' <summary>Shrinks the range to the first match inside it; with wdReplaceOne the match is replaced.</summary>
         Public Function Execute(ByVal FindText As String, ByVal ReplaceWith As String, ByVal MatchCase As Boolean,
-                                ByVal MatchWildcards As Boolean, ByVal Forward As Boolean, ByVal Wrap As WdFindWrap) As Boolean
+                                ByVal MatchWildcards As Boolean, ByVal Forward As Boolean, ByVal Wrap As WdFindWrap,
+                                Optional ByVal Replace As WdReplace = WdReplace.wdReplaceNone) As Boolean
             Dim i = Range.Text.IndexOf(FindText, If(MatchCase, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase))
             If i < 0 Then Return False
             Range.Start += i
             Range.End = Range.Start + FindText.Length
-            Range.Text = ReplaceWith
+            If Replace = WdReplace.wdReplaceOne Then Range.Text = ReplaceWith
             Return True
         End Function
     End Class
