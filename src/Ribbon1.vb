@@ -69,7 +69,7 @@ Public Class Ribbon1
                         'copy source Document
                         wDocSource.Range().Copy()
                         'set current position
-                        Dim curPage As Integer = 0
+                        Dim usersPerPage As Integer = 0
                         Dim curTable As Integer = 1
                         Dim curRow As Integer = 1
                         Dim curColumn As Integer = 1
@@ -111,9 +111,9 @@ Public Class Ribbon1
                                     Dim tableSizeRows As Integer = table.Rows.Count
                                     Dim tableSizeCols As Integer = table.Columns.Count
                                     'maxusers per page
-                                    curPage = tableSizeRows * tableSizeCols
+                                    usersPerPage = tableSizeRows * tableSizeCols
                                     'paste in pages
-                                    Dim pagecount As Integer = Math.Floor(listOfReplaces.Count / curPage)
+                                    Dim pagecount As Integer = Math.Floor(listOfReplaces.Count / usersPerPage)
                                     ' Adds floor(records / cells) extra copies of the source. For
                                     ' a 3x2 table with 13 records that is 2 extra, so 3 tables and
                                     ' 18 cells.
