@@ -1,6 +1,6 @@
 Imports Xunit
 
-Public Class JobTests
+Public Class RibbonTests
 
     <Fact>
     Sub Start_ShowsTheRibbonWithOnlyLoginEnabled()
